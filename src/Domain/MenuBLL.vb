@@ -7,9 +7,9 @@ Namespace Datamate.Mediware.CAS.Domain
         Public Function GetUserMenuData(ByVal HoCode As String, ByVal UserCode As String, ByVal UserName As String, ByVal ModuleCode As String, ByVal Rights As String, ByVal MenuType As String) As DataTable
             Dim ds As New DataSet
             ds.ReadXml(HttpContext.Current.Server.MapPath("~/App_Data/Menu.xml"))
-            Dim menuIds As New List(Of String)
+            Dim menuIds As New List(Of String), rightList As String() = Rights.Split(","c)
             For Each r As DataRow In ds.Tables("UserRight").Rows
-                If r("HoCode") = HoCode AndAlso r("UserCode") = UserCode AndAlso Array.IndexOf(Rights.Split(","c), r("Right")) > -1 Then menuIds.Add(r("MenuId"))
+                If r("HoCode") = HoCode AndAlso r("UserCode") = UserCode AndAlso Array.IndexOf(rightList, r("Right")) > -1 Then menuIds.Add(r("MenuId"))
             Next
             Dim dt As New DataTable
             dt.Columns.Add("MenuGroupId", GetType(Integer))
