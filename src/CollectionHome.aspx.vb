@@ -24,7 +24,9 @@ Public Class Collection_CollectionHome
         If Not Page.IsPostBack Then
             Dim gf As New GenFunction
             gf.CheckSession()
-            LoadMenu()
+            If Not LoadMenu() Then
+                menuContainer.InnerHtml = "<div style='margin-top:10px;padding-left:10px;font-size:12px;'>The menu could not be loaded. Please try again later.</div>"
+            End If
         End If
     End Sub
 

@@ -50,6 +50,7 @@ Public Class CollectionHomeTests
         Try
             Dim page As String = client.GetStringAsync(Site & Home).Result
             Assert.Contains("<iframe id=""contentFrame""", page)
+            Assert.Contains("The menu could not be loaded. Please try again later.", page)
         Finally
             IO.File.Move(menuFile & ".away", menuFile)
         End Try
