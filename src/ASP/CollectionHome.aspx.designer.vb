@@ -9,7 +9,7 @@ Namespace ASP
 
         Private Shared initialized As Boolean
         Private Shared stringResource As Object
-        Private Shared fileDependencies As Object
+        Private Shared wrappedFileDependencies As Object
 
         <System.Diagnostics.DebuggerNonUserCode()>
         Public Sub New()
@@ -25,7 +25,7 @@ Namespace ASP
                 dependencies(5) = "~/UIComponents/ToolBar.ascx"
                 dependencies(6) = "~/UIComponents/ToolBar.ascx.vb"
                 dependencies(7) = "~/Collection/CollectionHome.aspx.vb"
-                fileDependencies = Me.GetWrappedFileDependencies(dependencies)
+                wrappedFileDependencies = Me.GetWrappedFileDependencies(dependencies)
                 initialized = True
             End If
             Server.ScriptTimeout = 30000000
@@ -83,7 +83,7 @@ Namespace ASP
             MyBase.FrameworkInitialize()
             Me.SetStringResourcePointer(stringResource, 0)
             BuildControlTree(Me)
-            Me.AddWrappedFileDependencies(fileDependencies)
+            Me.AddWrappedFileDependencies(wrappedFileDependencies)
             Me.Request.ValidateInput()
         End Sub
 
